@@ -370,6 +370,10 @@ Public Class Form1
     Private Sub Form1_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Call save_posi_Form1()
         Call del_files_sub()
+        ' Under Mono, Application.Exit raises FormClosing again with no guard of its own.
+        Static exiting As Boolean
+        If exiting Then Exit Sub
+        exiting = True
         Application.Exit()
     End Sub
 
@@ -1138,6 +1142,7 @@ Public Class Form1
         '表示する
         f2.ShowDialog()
         Me.Show()
+        Me.Enabled = True   ' Mono leaves the hidden form disabled after the dialog
     End Sub
 
     Private Sub DispOutToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DispOutToolStripMenuItem.Click
@@ -1147,6 +1152,7 @@ Public Class Form1
         '表示する
         f3.ShowDialog()
         Me.Show()
+        Me.Enabled = True   ' Mono leaves the hidden form disabled after the dialog
     End Sub
 
     Private Sub DispInOutToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DispInOutToolStripMenuItem.Click
@@ -1156,6 +1162,7 @@ Public Class Form1
         '表示する
         f4.ShowDialog()
         Me.Show()
+        Me.Enabled = True   ' Mono leaves the hidden form disabled after the dialog
     End Sub
 
     Private Sub load_posi_Form1()     ' データファイルを読込み
@@ -1280,5 +1287,6 @@ Public Class Form1
         '表示する
         f6.ShowDialog()
         Me.Show()
+        Me.Enabled = True   ' Mono leaves the hidden form disabled after the dialog
     End Sub
 End Class

@@ -43,9 +43,9 @@ Public Class Form6
 
         If time_utc_jst = "all_utc" Then
             Label1.Text = "全てＵＴＣ"
-        ElseIf time_utc_jst = "all_utc" Then
+        ElseIf time_utc_jst = "all_jst" Then
             Label1.Text = "全てＪＳＴ"
-        ElseIf time_utc_jst = "all_utc" Then
+        ElseIf time_utc_jst = "ja_jst" Then
             Label1.Text = "国内はＪＳＴ"
         End If
 

@@ -215,6 +215,46 @@ Module Module1
         tFile.Close()
     End Sub
     ''' <summary>
+    ''' Writes one CSV row to fileName2 for each record of in_name: call, date, time, RST sent,
+    ''' RST received, mode, frequency and grid square, as the ADIF gives them.
+    ''' </summary>
+    Public Sub read_adif_LoTW_sub()
+        Dim sr As New System.IO.StreamReader(in_name, System.Text.Encoding.Default)
+        Dim tags() As String = sr.ReadToEnd.Split("<"c)
+        sr.Close()
+
+        FileOpen(fileNo2, fileName2, OpenMode.Output)
+        For Each tag As String In tags
+            Dim sArray() As String = tag.Split(">"c)
+            Dim tag_name As String = UCase(sArray(0).Split(":"c)(0))
+            Dim value As String = If(sArray.Length > 1, sArray(1).Trim(), "")
+            Select Case tag_name
+                Case "CALL" : call_adi = value
+                Case "QSO_DATE" : ymd_adi = value
+                Case "TIME_ON" : hhmm_adi = value
+                Case "RST_SENT" : sent_adi = value
+                Case "RST_RCVD" : rcvd_adi = value
+                Case "MODE" : mode_adi = value
+                Case "FREQ" : freq_adi = value
+                Case "GRIDSQUARE" : gl_adi = value
+                Case "EOH", "EOR"
+                    If tag_name = "EOR" Then
+                        Write(fileNo2, call_adi)
+                        Write(fileNo2, ymd_adi)
+                        Write(fileNo2, hhmm_adi)
+                        Write(fileNo2, sent_adi)
+                        Write(fileNo2, rcvd_adi)
+                        Write(fileNo2, mode_adi)
+                        Write(fileNo2, freq_adi)
+                        WriteLine(fileNo2, gl_adi)
+                    End If
+                    call_adi = "" : ymd_adi = "" : hhmm_adi = "" : sent_adi = ""
+                    rcvd_adi = "" : mode_adi = "" : freq_adi = "" : gl_adi = ""
+            End Select
+        Next
+        FileClose(fileNo2)
+    End Sub
+    ''' <summary>
     ''' lCount is module-level and is not reset here. Set it to 0 before each call, or the result
     ''' adds to the previous total.
     ''' </summary>

@@ -30,7 +30,9 @@ Module ini
     ''' </summary>
     Public Sub PutIni(ApName As String, KeyName As String, Param As String, Filename As String)
         '書き込み用 ApName、KeyNameがなかった場合新たな記述も行う
-        WritePrivateProfileString(ApName, KeyName, Param, Filename)    'APIの呼び出し
+        ' A setting not yet made is Nothing, which Mono's marshalling of a Declare string rejects;
+        ' & "" passes it as empty, and it reads back as "" either way.
+        WritePrivateProfileString(ApName, KeyName, Param & "", Filename)    'APIの呼び出し
     End Sub
 
     Public Sub ini_write()
