@@ -19,6 +19,7 @@ Public Class Form6
         ' from the conversion step.
         If out_rec = 0 Then
             If System.IO.File.Exists(out_name) = True Then
+                lCount = 0      ' GetLinesOfTextFile adds to it, so a second opening doubled the count
                 GetLinesOfTextFile((out_name))
             End If
         Else

@@ -55,22 +55,27 @@ Module Helpers
     ''' </summary>
     Sub Answer(click As Action, answer As Func(Of Form, Boolean))
         Dim ticks = 0, done = False
+        Dim failure As Exception = Nothing
         Dim t As New Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
                                ticks += 1
                                Dim dialog = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Visible AndAlso x.Modal)
                                If dialog Is Nothing Then Return
-                               If ticks > 100 Then
+                               Try
+                                   done = ticks <= 100 AndAlso answer(dialog)
+                               Catch ex As Exception
+                                   failure = ex
+                               End Try
+                               If done Then t.Stop()
+                               If failure IsNot Nothing OrElse ticks > 100 Then
                                    t.Stop()
                                    dialog.Close()
-                               ElseIf answer(dialog) Then
-                                   t.Stop()
-                                   done = True
                                End If
                            End Sub
         t.Start()
         click()
         t.Stop()
+        If failure IsNot Nothing Then Throw failure
         Assert.True(done, "the dialog was not answered")
     End Sub
 

@@ -66,12 +66,18 @@ Public Class ViewTests
         Using f = StartOn(Hamlog & JaRecord & vbCrLf & DxRecord & vbCrLf)
             f.RadioButton3.PerformClick()
             Convert(f)
+        End Using
+        ' The next start finds the CSV of the last run, and counts it.
+        out_rec = 0
+        Using f As New Form1()
+            f.Show()
             View(f, f.DispInOut2ToolStripMenuItem,
                  Function(view)
                      Dim form6 = CType(view, Form6)
                      If form6.TextBox1.Text = "" Then Return False
                      Assert.Equal(File.ReadAllText(in_name), form6.TextBox1.Text)
                      Assert.Equal("国内はＪＳＴ", form6.Label1.Text)
+                     Assert.Equal("件数： 2", form6.Label9.Text)
                      Dim grid = CType(form6.DataGridView1.DataSource, DataTable)
                      Assert.Equal(2, grid.Rows.Count)
                      Assert.Equal("Hawaii", grid.Rows(1)("QTH"))
@@ -81,6 +87,7 @@ Public Class ViewTests
             View(f, f.DispInOut2ToolStripMenuItem,
                  Function(view)
                      Assert.Equal(123, CType(view, Form6).DataGridView1.Columns(1).Width)
+                     Assert.Equal("件数： 2", CType(view, Form6).Label9.Text)
                      Return True
                  End Function)
         End Using
