@@ -77,7 +77,7 @@ int GetPrivateProfileStringA(const char *app, const char *key, const char *def,
     return n;
 }
 
-/* Replaces the key in its section, or adds it and the section; no value removes the key. */
+/* Replaces the key in its section, or adds it and the section, creating the file. */
 int WritePrivateProfileStringA(const char *app, const char *key, const char *value,
                                const char *file)
 {
@@ -98,13 +98,13 @@ int WritePrivateProfileStringA(const char *app, const char *key, const char *val
         strcpy(copy, lines[i]);
         kind = parse(copy, app, key, &old);
         if (kind == 1 || kind == 2) {
-            if (in && !done && value)
+            if (in && !done)
                 fprintf(f, "%s=%s\n", key, value);
             done |= in;
             in = kind == 1;
         }
         if (in && kind == 3) {
-            if (!done && value)
+            if (!done)
                 fprintf(f, "%s=%s\n", key, value);
             done = 1;
         } else
@@ -112,7 +112,7 @@ int WritePrivateProfileStringA(const char *app, const char *key, const char *val
         free(lines[i]);
     }
     free(lines);
-    if (!done && value) {
+    if (!done) {
         if (!in)
             fprintf(f, "[%s]\n", app);
         fprintf(f, "%s=%s\n", key, value);
