@@ -6,7 +6,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub StartShowsAndCountsTheLastInputFile()
-        Using f = StartOn(Hamlog & JaRecord & vbCrLf & DxRecord & vbCrLf)
+        Using f = StartOn(TwoContacts)
             Assert.Equal(Path.Combine(strPath.TrimEnd("\"c), "mylog.adi"), f.TextBox1.Text)
             Assert.Equal("入力件数 ： 2", f.Label6.Text)
             Assert.Equal(strPath & "mylog.csv", f.Label3.Text)
@@ -33,7 +33,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub ConversionWritesOneRowPerContact()
-        Using f = StartOn(Hamlog & JaRecord & vbCrLf & DxRecord & vbCrLf)
+        Using f = StartOn(TwoContacts)
             Assert.Equal({JaRow, DxRow}, Convert(f))
             Assert.Equal("出力件数 ： 2", f.Label4.Text)
             Assert.True(f.Enabled)
@@ -43,7 +43,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub TimeChoicesConvertUtcToJst()
-        Using f = StartOn(Hamlog & JaRecord & vbCrLf & DxRecord & vbCrLf)
+        Using f = StartOn(TwoContacts)
             f.RadioButton2.PerformClick()
             Dim rows = Convert(f)
             Assert.StartsWith("""JA1ABC"",""20/01/02"",""08:30J""", rows(0))
@@ -61,7 +61,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub BlankingOptionsClearTheirFields()
-        Using f = StartOn(Hamlog & JaRecord & vbCrLf & DxRecord & vbCrLf)
+        Using f = StartOn(TwoContacts)
             f.CheckBox1.Checked = True
             f.CheckBox2.Checked = True
             f.CheckBox3.Checked = True

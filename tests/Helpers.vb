@@ -9,6 +9,7 @@ Module Helpers
     Public Const Hamlog As String = "ADIF Export from Turbo HAMLOG/Win" & vbCrLf & "<ADIF_VER:5>3.1.0" & vbCrLf & "<EOH>" & vbCrLf
     Public Const JaRecord As String = "<CALL:6>JA1ABC <QSO_DATE:8>20200101 <TIME_ON:6>233000 <RST_SENT:3>599 <RST_RCVD:3>579 <FREQ:8>14.07412 <BAND:3>20m <MODE:2>CW <NAME:4>Taro <GRIDSQUARE:4>PM95 <EOR>"
     Public Const DxRecord As String = "<CALL:6>KH6ABC <QSO_DATE:8>20200102 <TIME_ON:4>0115 <RST_SENT:2>59 <RST_RCVD:2>57 <BAND:3>40m <MODE:3>SSB <EOR>"
+    Public Const TwoContacts As String = Hamlog & JaRecord & vbCrLf & DxRecord & vbCrLf
 
     ''' <summary>
     ''' Points strPath at a new folder holding the data files, as the program's own folder, and

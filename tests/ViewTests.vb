@@ -18,7 +18,7 @@ Public Class ViewTests
 
     <Fact>
     Public Sub InputViewShowsTheLogAndItsCount()
-        Using f = StartOn(Hamlog & JaRecord & vbCrLf & DxRecord & vbCrLf)
+        Using f = StartOn(TwoContacts)
             View(f, f.DispInToolStripMenuItem,
                  Function(view)
                      Dim form2 = CType(view, Form2)
@@ -32,7 +32,7 @@ Public Class ViewTests
 
     <Fact>
     Public Sub OutputViewShowsTheCsv()
-        Using f = StartOn(Hamlog & JaRecord & vbCrLf & DxRecord & vbCrLf)
+        Using f = StartOn(TwoContacts)
             Convert(f)
             View(f, f.DispOutToolStripMenuItem,
                  Function(view)
@@ -48,7 +48,7 @@ Public Class ViewTests
 
     <Fact>
     Public Sub InputAndOutputViewShowsBothFiles()
-        Using f = StartOn(Hamlog & JaRecord & vbCrLf & DxRecord & vbCrLf)
+        Using f = StartOn(TwoContacts)
             Convert(f)
             View(f, f.DispInOutToolStripMenuItem,
                  Function(view)
@@ -63,7 +63,7 @@ Public Class ViewTests
 
     <Fact>
     Public Sub SecondInputAndOutputViewShowsTheGridAndKeepsItsWidths()
-        Using f = StartOn(Hamlog & JaRecord & vbCrLf & DxRecord & vbCrLf)
+        Using f = StartOn(TwoContacts)
             f.RadioButton3.PerformClick()
             Convert(f)
         End Using
