@@ -609,6 +609,7 @@ Public Class Form1
                 his_hl = ""
                 my_hl = ""
                 freq_hl = ""
+                freq = ""
                 band_hl = ""
                 gl_hl = ""
                 name_hl = ""
@@ -695,7 +696,7 @@ Public Class Form1
                     band = sArray(1)
 
                     ' freq is set only from BAND and is used when the record has no FREQ. A band
-                    ' not listed here leaves freq as it was.
+                    ' not listed here leaves freq blank.
                     Select Case band       '１、表示１
 
                         Case "160M"
@@ -1186,6 +1187,7 @@ Public Class Form1
     End Sub
 
     Private Sub save_posi_Form1()
+        If Me.WindowState = FormWindowState.Minimized Then Exit Sub ' a minimized window has no place to keep
         Form1_Top = Me.Top.ToString
         Form1_Left = Me.Left.ToString
         Form1_Height = Me.Height.ToString

@@ -29,11 +29,13 @@ Public Class Form2
     TextBox1.Visible = False
     TextBox1.Clear()
 
-    Dim stReader As New System.IO.StreamReader(in_name, _
-    System.Text.Encoding.Default)
-    ' 文字列として読み込む
-    TextBox1.Text = stReader.ReadToEnd
-    stReader.Close()
+    If System.IO.File.Exists(in_name) Then
+      Dim stReader As New System.IO.StreamReader(in_name, _
+      System.Text.Encoding.Default)
+      ' 文字列として読み込む
+      TextBox1.Text = stReader.ReadToEnd
+      stReader.Close()
+    End If
 
     ' 編集カーソルを最後に移動
     TextBox1.Select(TextBox1.Text.Length, 0)
@@ -82,6 +84,7 @@ Public Class Form2
   End Sub
   '
   Private Sub save_posi_Form2()
+    If Me.WindowState = FormWindowState.Minimized Then Exit Sub ' a minimized window has no place to keep
     Form2_Top = Me.Top.ToString
     Form2_Left = Me.Left.ToString
     Form2_Height = Me.Height.ToString

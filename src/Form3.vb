@@ -54,6 +54,7 @@ Public Class Form3
   End Sub
 
   Private Sub save_posi_Form3()
+    If Me.WindowState = FormWindowState.Minimized Then Exit Sub ' a minimized window has no place to keep
     Form3_Top = Me.Top.ToString
     Form3_Left = Me.Left.ToString
     Form3_Height = Me.Height.ToString

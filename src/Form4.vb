@@ -14,9 +14,11 @@ Public Class Form4
   Private Sub Form4_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
     TextBox1.Visible = False
     TextBox2.Visible = False
-    Dim sr1 As New System.IO.StreamReader(in_name, System.Text.Encoding.Default)
-    TextBox1.Text = sr1.ReadToEnd
-    sr1.Close()
+    If System.IO.File.Exists(in_name) Then
+      Dim sr1 As New System.IO.StreamReader(in_name, System.Text.Encoding.Default)
+      TextBox1.Text = sr1.ReadToEnd
+      sr1.Close()
+    End If
     Dim sr2 As New System.IO.StreamReader(out_name, System.Text.Encoding.Default)
     TextBox2.Text = sr2.ReadToEnd
     sr2.Close()
@@ -60,6 +62,7 @@ Public Class Form4
   End Sub
 
   Private Sub save_posi_Form4()
+    If Me.WindowState = FormWindowState.Minimized Then Exit Sub ' a minimized window has no place to keep
     Form4_Top = Me.Top.ToString
     Form4_Left = Me.Left.ToString
     Form4_Height = Me.Height.ToString

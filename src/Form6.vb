@@ -78,9 +78,11 @@ Public Class Form6
 
         ' The input log is re-read on every activation, so the text box reflects the file as it is
         ' now. Hiding the box first avoids redrawing during a large load.
-        Dim sr1 As New System.IO.StreamReader(in_name, System.Text.Encoding.Default)
-        TextBox1.Text = sr1.ReadToEnd
-        sr1.Close()
+        If System.IO.File.Exists(in_name) Then
+            Dim sr1 As New System.IO.StreamReader(in_name, System.Text.Encoding.Default)
+            TextBox1.Text = sr1.ReadToEnd
+            sr1.Close()
+        End If
         ' Puts the caret at the end with no selection, so the whole text is not left highlighted.
         TextBox1.Select(TextBox1.Text.Length, 0)
         Me.Refresh()
@@ -119,6 +121,7 @@ Public Class Form6
     End Sub
 
     Private Sub save_posi_Form6()
+        If Me.WindowState = FormWindowState.Minimized Then Exit Sub ' a minimized window has no place to keep
 
         Form6_Top = Me.Top.ToString
         Form6_Left = Me.Left.ToString

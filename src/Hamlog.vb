@@ -291,17 +291,17 @@ Module Hamlog
         Lib "Hamlog50.dll" (ByRef p As TIDXh, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef s As String, ByVal l As Integer) As Integer
 
     ''' <summary>
-    ''' Unlike idx_next and idx_search, these three take p ByVal. The library works on a copy, and
-    ''' the caller's TIDXh is not updated.
+    ''' Like idx_next and idx_search, these three take p ByRef, so the library moves the caller's
+    ''' TIDXh.
     ''' </summary>
     Public Declare Function idx_back _
-        Lib "Hamlog50.dll" (ByVal p As TIDXh) As Integer
+        Lib "Hamlog50.dll" (ByRef p As TIDXh) As Integer
 
     Public Declare Function idx_top _
-        Lib "Hamlog50.dll" (ByVal p As TIDXh) As Integer
+        Lib "Hamlog50.dll" (ByRef p As TIDXh) As Integer
 
     Public Declare Function idx_bottom _
-        Lib "Hamlog50.dll" (ByVal p As TIDXh) As Integer
+        Lib "Hamlog50.dll" (ByRef p As TIDXh) As Integer
 
     Public Declare Function SetDbsShare _
         Lib "Hamlog50.dll" (ByVal i As Integer) As Boolean
@@ -310,7 +310,7 @@ Module Hamlog
         Lib "Hamlog50.dll" (ByRef p As TIDXh) As Integer
 
     Public Declare Sub Sleep _
-        Lib "kernel32" (ByVal milliseconds As Long)
+        Lib "kernel32" (ByVal milliseconds As Integer)
 
     Public Const KAKUNIN_NO As Integer = &H10
 

@@ -62,8 +62,8 @@ Module UTC_JST_conv
         End If
         ymd_t = yy_ & "/" & mm_ & "/" & dd_ & " " & h_ & ":" & m_
         ' JST is UTC+9, so 120104 1409 becomes 2012/01/04 05:09, giving "120104" and "0509U".
-        ymd_ = Format(DateAdd("h", -9, ymd_t), "yyyy/MM/dd hh:mm")
-        ' Positions follow "yyyy/MM/dd hh:mm": year 1-4, month 6-7, day 9-10, hour 12-13, minute
+        ymd_ = Format(DateAdd("h", -9, ymd_t), "yyyy/MM/dd HH:mm")
+        ' Positions follow "yyyy/MM/dd HH:mm": year 1-4, month 6-7, day 9-10, hour 12-13, minute
         ' 15-16.
         yy_ = Mid(ymd_, 3, 2)
         mm_ = Mid(ymd_, 6, 2)
@@ -93,7 +93,7 @@ Module UTC_JST_conv
             yy_ = "20" & yy_
         End If
         ymd_t = yy_ & "/" & mm_ & "/" & dd_ & " " & h_ & ":" & m_
-        ymd_ = Format(DateAdd("h", 9, ymd_t), "yyyy/MM/dd hh:mm")
+        ymd_ = Format(DateAdd("h", 9, ymd_t), "yyyy/MM/dd HH:mm")
         yy_ = Mid(ymd_, 3, 2)
         mm_ = Mid(ymd_, 6, 2)
         dd_ = Mid(ymd_, 9, 2)
@@ -101,7 +101,7 @@ Module UTC_JST_conv
         m_ = Mid(ymd_, 15, 2)
         yymmdd_t = yy_ & mm_ & dd_
         hhmm_t = h_ & m_ & "J"
-        thw_yymmdd = Mid(yy_, 2, 2) & "/" & mm_ & "/" & dd_
+        thw_yymmdd = yy_ & "/" & mm_ & "/" & dd_
         thw_hhmm = h_ & ":" & m_ & "J"
     End Sub
 
@@ -125,10 +125,9 @@ Module UTC_JST_conv
         ' is set to it.
         jDT = TimeZoneInfo.ConvertTimeFromUtc(uDT, TimeZoneInfo.Local)
 
-        strDate1 = jDT.ToShortDateString()
+        strDate1 = jDT.ToString("yyyy/MM/dd", Globalization.CultureInfo.InvariantCulture)
         thw_yymmdd = Right(strDate1, 8)
-        strTime1 = jDT.ToShortTimeString()
-        ' A short time such as "8:00" becomes "08:00" and "23:09" stays "23:09".
+        strTime1 = jDT.ToString("HH:mm", Globalization.CultureInfo.InvariantCulture)
         thw_hhmm = Right("0" & strTime1, 5) & "J"
     End Sub
 
@@ -140,12 +139,20 @@ Module UTC_JST_conv
         Dim strTime1 As String
         Dim date2 As DateTime
 
+        ymd_ = Left(adi_yymmdd, 4)
+        mm_ = Mid(adi_yymmdd, 5, 2)
+        dd_ = Right(adi_yymmdd, 2)
+        h_ = Left(adi_hhmm, 2)
+        m_ = Mid(adi_hhmm, 3, 2)
+        s_ = "00"
         jDT = New DateTime(CInt(ymd_), CInt(mm_), CInt(dd_), CInt(h_), CInt(m_), CInt(s_))
         ' A DateTime of unspecified kind is read as local time here.
         uDT = TimeZoneInfo.ConvertTimeToUtc(jDT)
 
-        strDate1 = uDT.ToShortDateString()
-        strTime1 = uDT.ToShortTimeString()
+        strDate1 = uDT.ToString("yyyy/MM/dd", Globalization.CultureInfo.InvariantCulture)
+        strTime1 = uDT.ToString("HH:mm", Globalization.CultureInfo.InvariantCulture)
+        thw_yymmdd = Right(strDate1, 8)
+        thw_hhmm = strTime1 & "U"
         Console.WriteLine("{0} / {1}", uDT, uDT.Kind)
         uStr1 = CStr(uDT)
 

@@ -267,6 +267,7 @@ Module Module1
             tFile.ReadLine()
             lCount = lCount + 1
         Loop
+        tFile.Close()
 
         Return lCount
 

@@ -42,10 +42,10 @@ Module get_thw_code
     Public calls_m As String
     Public calls_p As String
     Public calls_mp As String
-    Public dx_calls As String
+    Public dx_calls() As String
     Public get_hamlog_calls As String
     Public get_hamlog_calls_mae As String
-    Public mng_calls As String
+    Public mng_calls() As String
     Public dx_ As String
     Public qth As String
     Public rno As Integer
@@ -83,9 +83,9 @@ Module get_thw_code
     Private cty_conv(50, 2) As String
 
     Public Sub cty_dat_sep()
-        ' The message does not stop the sub; the StreamReader below still needs the file.
         If Dir(strPath + "cty.dat", FileAttribute.Normal) = "" Then
             MsgBox(strPath + "cty.dat　がありません。")
+            Exit Sub
         End If
 
         ' テキストファイル名
@@ -232,6 +232,7 @@ Module get_thw_code
 
         If Dir(strPath + "cty_dat3.txt", FileAttribute.Normal) = "" Then
             MsgBox(strPath + "cty_dat3.txt　がありません。")
+            Exit Sub
         End If
         ' テキストファイル名
         fileName3 = strPath + "cty_dat3.txt"
@@ -293,7 +294,7 @@ Module get_thw_code
 
     Public Sub make_dx_mas3()
         ' Errors do not stop this sub; a failing statement is skipped and execution goes on with
-        ' the next one.
+        ' the next one. Only a cty_dat3.txt that cannot be opened ends it.
         On Error Resume Next
         If Dir(strPath + "cty_dat3.txt", FileAttribute.Normal) = "" Then
             MsgBox(strPath + "cty_dat3.txt　がありません。")
@@ -303,6 +304,7 @@ Module get_thw_code
         fileName4 = strPath + "cty_dat7.txt"
         ' StreamReaderインスタンス生成
         Dim sr As New System.IO.StreamReader(fileName3, System.Text.Encoding.Default)
+        If sr Is Nothing Then Exit Sub
         FileOpen(fileNo4, fileName4, OpenMode.Output)
 
         fp = 0
@@ -378,7 +380,7 @@ Module get_thw_code
         Loop
         ' The last run has no following line to end it, so it is written after the loop.
         cty_No = Right("   " & i, 3)
-        temp_a = Left(prefix_mae + Space(12), 12) + cty_No + "   "
+        temp_a = Left(prefix_mae + Space(16), 16) + cty_No + "   "
         temp_b = Left(wac_mae + Space(10), 10)
         WriteLine(fileNo4, "'" + temp_a + temp_b)
 
@@ -455,6 +457,7 @@ Module get_thw_code
 
         If Dir(strPath + "cty_mastS.txt", FileAttribute.Normal) = "" Then
             MsgBox(strPath + "cty_mastS.txt　がありません。")
+            Exit Sub
         End If
 
         For j As Integer = 48 To 90
@@ -814,6 +817,7 @@ Module get_thw_code
                     End If
                 End If
             Next j
+            If z = 1 Then Exit For ' the longest key wins
         Next Llz
     End Sub
 
@@ -1169,10 +1173,10 @@ Start:
         get_hamlog_calls_mae = get_hamlog_calls
         tmp = Trim(get_hamlog_calls)
         '!! ---------------------------------------------
-        Dim mmmm, high, low, half As Integer
+        Dim high, low, half As Integer
         ' 検索作業用変数の初期化（探索開始直近での初期化が望ましい）
         low = 1                          ' 配列１データ目の要素番号を格納
-        high = cty_kazu - 1             ' 配列２データ目の要素番号を格納
+        high = mng_rec                  ' 配列２データ目の要素番号を格納
 
         ' ２データの間を中央を指すインデックスを検索ごとに狭めていく
         '!! ---------------------------------------------

@@ -38,6 +38,10 @@ Public Class Form1Tests
             Assert.Equal("出力件数 ： 2", f.Label4.Text)
             Assert.True(f.Enabled)
             Assert.True(f.DispOutToolStripMenuItem.Enabled)
+
+            ' A band with no frequency in the list leaves it blank, not the last record's.
+            WriteLog(Path.GetDirectoryName(in_name), TwoContacts & "<CALL:6>KH6ABC <QSO_DATE:8>20200102 <TIME_ON:4>0115 <BAND:4>70cm <EOR>" & vbCrLf)
+            Assert.Equal("""""", Convert(f)(2).Split(","c)(5))
         End Using
     End Sub
 

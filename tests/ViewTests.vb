@@ -27,6 +27,9 @@ Public Class ViewTests
                      Assert.Contains("件数 : 2", form2.Text)
                      Return True
                  End Function)
+            ' A log moved away since it was chosen leaves the view empty.
+            File.Delete(in_name)
+            View(f, f.DispInToolStripMenuItem, Function(view) CType(view, Form2).TextBox1.Visible AndAlso CType(view, Form2).TextBox1.Text = "")
         End Using
     End Sub
 
@@ -58,6 +61,8 @@ Public Class ViewTests
                      Assert.Equal(File.ReadAllText(out_name), form4.TextBox2.Text)
                      Return True
                  End Function)
+            File.Delete(in_name)
+            View(f, f.DispInOutToolStripMenuItem, Function(view) CType(view, Form4).TextBox2.Visible)
         End Using
     End Sub
 
@@ -90,6 +95,8 @@ Public Class ViewTests
                      Assert.Equal("件数： 2", CType(view, Form6).Label9.Text)
                      Return True
                  End Function)
+            File.Delete(in_name)
+            View(f, f.DispInOut2ToolStripMenuItem, Function(view) CType(view, Form6).TextBox1.Visible AndAlso CType(view, Form6).TextBox1.Text = "")
         End Using
     End Sub
 End Class
