@@ -436,9 +436,8 @@ Public Class Form1
                     ' second pass relies on. The line was uppercased above, so every value read
                     ' later is uppercase too.
                     temp = Trim(Replace(temp, " ", ""))   'スペースの削除 2015.01.02
-                    Dim sl As String(), temp_ As String
-                    temp_ = temp
-                    sl = temp_.Split("<"c)
+                    Dim sl As String()
+                    sl = temp.Split("<"c)
                     Dim i As Integer
                     For i = 0 To sl.GetUpperBound(0)
                         If Trim(sl(i)) <> "" Then
@@ -626,12 +625,10 @@ Public Class Form1
                 ' match GRIDSQUARE, NAME or MODE. The value is whatever follows ">", and its
                 ' declared length is not checked.
                 If InStr(temp, "<CALL:", CompareMethod.Text) <> 0 Then
-                    Dim X = temp
-                    Dim sArray() = X.Split(">")
+                    Dim sArray() = temp.Split(">")
                     calls_hl = sArray(1)
                 ElseIf InStr(temp, "<QSO_DATE:8", CompareMethod.Text) <> 0 Then
-                    Dim X = tmp
-                    Dim sArray() = X.Split(">")
+                    Dim sArray() = tmp.Split(">")
                     tmp = sArray(1)
                     adi_yymmdd = tmp
                     ymd_yyyy = Mid(tmp, 3, 2)
@@ -639,47 +636,39 @@ Public Class Form1
                     ymd_dd = Microsoft.VisualBasic.Right(tmp, 2)
                     ymd_hl = ymd_yyyy & "/" & ymd_mm & "/" & ymd_dd
                 ElseIf InStr(temp, "<TIME_ON:6>", CompareMethod.Text) <> 0 Then
-                    Dim X = tmp
-                    Dim sArray() = X.Split(">")
+                    Dim sArray() = tmp.Split(">")
                     tmp = sArray(1)
                     adi_hhmm = tmp
                     hhmm_hh = Microsoft.VisualBasic.Left(tmp, 2)
                     hhmm_mm = Mid(tmp, 3, 2)
                     hhmm_hl = hhmm_hh & ":" & hhmm_mm & "U"
                 ElseIf InStr(temp, "<TIME_ON:4>", CompareMethod.Text) <> 0 Then
-                    Dim X = tmp
-                    Dim sArray() = X.Split(">")
+                    Dim sArray() = tmp.Split(">")
                     tmp = sArray(1)
                     adi_hhmm = tmp
                     hhmm_hh = Microsoft.VisualBasic.Left(tmp, 2)
                     hhmm_mm = Microsoft.VisualBasic.Right(tmp, 2)
                     hhmm_hl = hhmm_hh & ":" & hhmm_mm & "U"
                 ElseIf InStr(temp, "<RST_SENT:", CompareMethod.Text) <> 0 Then
-                    Dim X = tmp
-                    Dim sArray() = X.Split(">")
+                    Dim sArray() = tmp.Split(">")
                     his_hl = sArray(1)
                 ElseIf InStr(temp, "<RST_RCVD:", CompareMethod.Text) <> 0 Then
-                    Dim X = tmp
-                    Dim sArray() = X.Split(">")
+                    Dim sArray() = tmp.Split(">")
                     my_hl = sArray(1)
                 ElseIf InStr(temp, "<NAME:", CompareMethod.Text) <> 0 Then
-                    Dim X = tmp
-                    Dim sArray() = X.Split(">")
+                    Dim sArray() = tmp.Split(">")
                     name_hl = sArray(1)
                 ElseIf InStr(temp, "<GRIDSQUARE:", CompareMethod.Text) <> 0 Then
-                    Dim X = tmp
-                    Dim sArray() = X.Split(">")
+                    Dim sArray() = tmp.Split(">")
                     gl_hl = sArray(1)
                 ElseIf InStr(temp, "<FREQ:", CompareMethod.Text) <> 0 Then
-                    Dim X = tmp
-                    Dim sArray() = X.Split(">")
+                    Dim sArray() = tmp.Split(">")
                     tmp = sArray(1)
 
                     ' Decimals are cut to three places, not rounded: "14.07412" gives "14.074". A
                     ' value without a point, such as "7", passes through unchanged.
                     If InStr(tmp, ".", CompareMethod.Text) <> 0 Then        '2017.10.04
-                        Dim X1 = tmp
-                        Dim sArray1() = X1.Split(".")
+                        Dim sArray1() = tmp.Split(".")
                         freq_hl = sArray1(0) & "." & Microsoft.VisualBasic.Left(sArray1(1), 3)
 
                     Else                                                    '2018.10.10
@@ -687,12 +676,10 @@ Public Class Form1
                     End If
 
                 ElseIf InStr(temp, "<FREQ_RX:", CompareMethod.Text) <> 0 Then       '2018.10.10
-                    Dim X = tmp
-                    Dim sArray() = X.Split(">")
+                    Dim sArray() = tmp.Split(">")
                     tmp = sArray(1)
                 ElseIf InStr(temp, "<BAND:", CompareMethod.Text) <> 0 Then
-                    Dim X = tmp
-                    Dim sArray() = X.Split(">")
+                    Dim sArray() = tmp.Split(">")
                     band = sArray(1)
 
                     ' freq is set only from BAND and is used when the record has no FREQ. A band
@@ -726,8 +713,7 @@ Public Class Form1
                     End Select
 
                 ElseIf InStr(temp, "<MODE:", CompareMethod.Text) <> 0 Then
-                    Dim X = temp
-                    Dim sArray() = X.Split(">")
+                    Dim sArray() = temp.Split(">")
                     mode_hl = sArray(1)
                 End If
 
@@ -765,8 +751,7 @@ Public Class Form1
             temp = sr.ReadLine
             Dim sl As String()
             If Microsoft.VisualBasic.Left(temp, 1) <> " " Then
-                Dim X = temp
-                sl = X.Split(":")
+                sl = temp.Split(":")
                 entity_name = Trim(sl(0))
                 ' Lines not starting with a space are colon-separated headers, and the eighth
                 ' field is the code, so a header with fewer than eight fields throws. Indented
@@ -801,15 +786,13 @@ Public Class Form1
 
                     '(の後ろを削除
                     If InStr(sl2(i2), "(", CompareMethod.Text) <> 0 Then
-                        Dim X2 = sl2(i2)
-                        Dim sArray2() = X2.Split("(")
+                        Dim sArray2() = sl2(i2).Split("(")
                         sl2(i2) = sArray2(0)
 
                     End If
                     '[の後ろを削除
                     If InStr(sl2(i2), "[", CompareMethod.Text) <> 0 Then
-                        Dim X2 = sl2(i2)
-                        Dim sArray2() = X2.Split("[")
+                        Dim sArray2() = sl2(i2).Split("[")
                         sl2(i2) = sArray2(0)
                     End If
 
@@ -839,8 +822,7 @@ Public Class Form1
 
             Dim sl As String()
             Dim i As Integer
-            Dim X = temp
-            sl = X.Split(",")
+            sl = temp.Split(",")
 
             entity_name = Trim(sl(0))
             cty = UCase(Trim(sl(1)))
@@ -869,10 +851,9 @@ Public Class Form1
 
             temp = sr3.ReadLine
             temp_b = ""
-            Dim X = temp
             Dim sl As String()
 
-            sl = X.Split(",")
+            sl = temp.Split(",")
             entity = Trim(sl(2))
 
             If InStr(entity, "=", CompareMethod.Text) <> 0 Then
@@ -914,14 +895,12 @@ Public Class Form1
                 'split メソッドでバラバラにする
                 tmp = ListBox1.Items(tfp).ToString
                 Dim sl As String()
-                Dim X = tmp
-                sl = X.Split(",")
+                sl = tmp.Split(",")
 
                 ' "=" marks an exact callsign. Those go to full_call_ary with "=" removed, and
                 ' everything else goes to prefix_ary.
                 If InStr(sl(1), "=", CompareMethod.Text) <> 0 Then
-                    Dim X1 = sl(1)
-                    full_call_ary(fp, 0) = Trim(X1.Replace("=", ""))     'エンティティ名
+                    full_call_ary(fp, 0) = Trim(sl(1).Replace("=", ""))     'エンティティ名
                     full_call_ary(fp, 1) = Trim(sl(2))     '国名略称
                     full_call_ary(fp, 2) = Trim(sl(3))     '国名 
                     fp = fp + 1
@@ -950,9 +929,8 @@ Public Class Form1
         Do While sr_thw_mas.Peek() <> -1
 
             temp = sr_thw_mas.ReadLine
-            Dim X = temp
             Dim sl As String()
-            sl = X.Split(",")
+            sl = temp.Split(",")
             ' Columns 0, 1 and 3 are kept and column 2 is skipped. A line with fewer than four
             ' fields throws.
             cty_dat2thw_mas_ary(fp, 0) = Trim(sl(0))
@@ -1050,7 +1028,7 @@ Public Class Form1
     Private Sub search_calls2cty_sub()
 
         cFind = 0                           '見つからない
-        Dim i1 As Integer = 0               'flag
+        Dim hit_flag As Integer = 0               'flag
         Dim i As Integer
 
         For i = 0 To prefix_rec       '最後まで    'サーチしてもらう文字列より短い呼出に対応 2014.02.28
@@ -1065,12 +1043,12 @@ Public Class Form1
                 cFind_cty = prefix_ary(i, 1)
                 cFind_entity_name = prefix_ary(i, 2)
 
-                i1 = 1
+                hit_flag = 1
                 Exit For            '//発見したので探索終了
             End If
         Next
 
-        If i1 = 1 Then get_thw_code_sub()
+        If hit_flag = 1 Then get_thw_code_sub()
 
     End Sub
 
