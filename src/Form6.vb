@@ -20,7 +20,7 @@ Public Class Form6
         If out_rec = 0 Then
             If System.IO.File.Exists(out_name) = True Then
                 lCount = 0      ' GetLinesOfTextFile adds to it, so a second opening doubled the count
-                GetLinesOfTextFile((out_name))
+                GetLinesOfTextFile(out_name)
             End If
         Else
             lCount = out_rec
@@ -218,7 +218,6 @@ Public Class Form6
         End If
 
         Dim width() As String
-        Dim delim As String
         ' Sixteen widths, one per column in the order added to TB below.
         DataGridView1_cell_width_initial = "50,100,60,50,40,40,50,50,50,50,30,40,60,50,50,30"
         If System.IO.File.Exists(strPath + "tmp\DataGridView1_cell_width.csv") = True Then
@@ -235,8 +234,7 @@ Public Class Form6
         If Trim(DataGridView1_cell_width) = "" Then
             DataGridView1_cell_width = DataGridView1_cell_width_initial
         End If
-        delim = ","
-        width = DataGridView1_cell_width.Split(delim.ToCharArray)
+        width = DataGridView1_cell_width.Split(","c)
 
         TB.Columns.Add("No", Type.GetType("System.String"))
         TB.Columns.Add("Callsign", Type.GetType("System.String"))
@@ -265,9 +263,7 @@ Public Class Form6
             ' Quotes are removed before splitting on commas. Each line must yield at least 15
             ' fields, or cells(r_work) is out of range; fields past the 15th are ignored.
             tmp = Replace(tmp, """", "")
-            Dim delim4 As String = ","
-            Dim cell As String = tmp
-            Dim cells() As String = cell.Split(delim4.ToCharArray)
+            Dim cells() As String = tmp.Split(","c)
             ' Row number right-aligned in four characters. For example, 7 becomes "   7", and
             ' 12345 becomes "2345".
             R(0) = Microsoft.VisualBasic.Right("    " + i.ToString, 4)
@@ -293,7 +289,6 @@ Public Class Form6
     Private Sub get_DataGridView1_cell_width_sub()
 
         fileName5 = strPath + "tmp\DataGridView1_cell_width.csv"
-        Dim R(15) As String
         tmp4 = ""
         For i As Integer = 0 To 14
             tmp4 = tmp4 & DataGridView1.Columns(i).Width & ","
@@ -316,7 +311,7 @@ Public Class Form6
     Public Class dgvRowHeaderCell
         Inherits DataGridViewRowHeaderCell
         Protected Overrides Sub Paint(ByVal graphics As System.Drawing.Graphics, ByVal clipBounds As System.Drawing.Rectangle, ByVal cellBounds As System.Drawing.Rectangle, ByVal rowIndex As Integer, ByVal cellState As System.Windows.Forms.DataGridViewElementStates, ByVal value As Object, ByVal formattedValue As Object, ByVal errorText As String, ByVal cellStyle As System.Windows.Forms.DataGridViewCellStyle, ByVal advancedBorderStyle As System.Windows.Forms.DataGridViewAdvancedBorderStyle, ByVal paintParts As System.Windows.Forms.DataGridViewPaintParts)
-            MyBase.Paint(graphics, clipBounds, cellBounds, rowIndex, cellState, value, formattedValue, errorText, cellStyle, advancedBorderStyle, CType((Not DataGridViewPaintParts.ContentBackground), System.Windows.Forms.DataGridViewPaintParts))
+            MyBase.Paint(graphics, clipBounds, cellBounds, rowIndex, cellState, value, formattedValue, errorText, cellStyle, advancedBorderStyle, Not DataGridViewPaintParts.ContentBackground)
         End Sub
     End Class
 
@@ -326,7 +321,7 @@ Public Class Form6
     Public Class dgvColumnHeaderCell
         Inherits DataGridViewColumnHeaderCell
         Protected Overrides Sub Paint(ByVal graphics As System.Drawing.Graphics, ByVal clipBounds As System.Drawing.Rectangle, ByVal cellBounds As System.Drawing.Rectangle, ByVal rowIndex As Integer, ByVal cellState As System.Windows.Forms.DataGridViewElementStates, ByVal value As Object, ByVal formattedValue As Object, ByVal errorText As String, ByVal cellStyle As System.Windows.Forms.DataGridViewCellStyle, ByVal advancedBorderStyle As System.Windows.Forms.DataGridViewAdvancedBorderStyle, ByVal paintParts As System.Windows.Forms.DataGridViewPaintParts)
-            MyBase.Paint(graphics, clipBounds, cellBounds, rowIndex, cellState, value, formattedValue, errorText, cellStyle, advancedBorderStyle, CType((Not DataGridViewPaintParts.ContentBackground), System.Windows.Forms.DataGridViewPaintParts))
+            MyBase.Paint(graphics, clipBounds, cellBounds, rowIndex, cellState, value, formattedValue, errorText, cellStyle, advancedBorderStyle, Not DataGridViewPaintParts.ContentBackground)
         End Sub
     End Class
 
