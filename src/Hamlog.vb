@@ -260,8 +260,8 @@ Module Hamlog
 
     Public TJccgMas_ As TJccgMas
 
-    Public Th1 As Integer = (0)
-    Public Th2 As Integer = (1)
+    Public Th1 As Integer = 0
+    Public Th2 As Integer = 1
 
     Private Vsd As Integer
     Private Vrecno As Integer

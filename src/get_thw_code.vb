@@ -28,7 +28,7 @@ Module get_thw_code
     Private dxcc_mas_code2() As String
     Private dxcc_mas_buro2() As String
 
-    Public mmmm As Integer
+    Public mng_find_flag As Integer
     Public cont_flag As Integer
 
     Private dxcc_no_ary_code_h() As String
@@ -1185,7 +1185,7 @@ Start:
             half = (low + high) \ 2            ' 中央のインデックスを計算
 
             If dx_calls(half) = tmp Then   ' 検索値が見つかった場合
-                mmmm = -1
+                mng_find_flag = -1
                 get_mng_calls = mng_calls(half)
                 Exit Sub
             ElseIf dx_calls(half) > tmp Then  ' 検索値が現在のインデックスより前にある場合
